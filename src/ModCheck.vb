@@ -405,15 +405,17 @@ Module ModCheck
         ''' </summary>
         Private Sub FuCheckSectiCascade()
             Dim i As Integer
+            ' Reset, so the cascade's messages do not repeat the last section's block.
+            Danger_Stvor = ""
             ' Starts at 1 to compare each section with the one before it. Lci must not decrease
             ' downstream, and equal distances pass.
             For i = 1 To NumberOfSect - 1
-                If (Lci(i) < Lci(i - 1)) Then Danger_Stvor = Danger_Stvor & "Не соответствует требованиям монотонности удаления от гидроузла Lci = " & Lci(i) & " морфоствора № = " & i & vbNewLine
+                If (Lci(i) < Lci(i - 1)) Then Danger_Stvor = Danger_Stvor & "Не соответствует требованиям монотонности удаления от гидроузла Lci = " & Lci(i) & " морфоствора № = " & (i + 1) & vbNewLine
             Next i
             For i = 1 To NumberOfSect - 1
                 ' The water edge must not rise from one section to the next. Equal elevations
                 ' pass.
-                If Zbi(i) > Zbi(i - 1) Then Danger_Stvor = Danger_Stvor & "ВНИМАНИЕ! Не соответствует требованиям монотонности убывания отметка уреза воды Zbi = " & Zbi(i) & " морфоствора № = " & i & vbNewLine
+                If Zbi(i) > Zbi(i - 1) Then Danger_Stvor = Danger_Stvor & "ВНИМАНИЕ! Не соответствует требованиям монотонности убывания отметка уреза воды Zbi = " & Zbi(i) & " морфоствора № = " & (i + 1) & vbNewLine
             Next i
 
             ' Appends without a leading line break, unlike the per-section blocks.

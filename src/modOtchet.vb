@@ -563,6 +563,151 @@ Module modOtchet
 
         End Sub
 
+        ''' <summary>
+        ''' Reports on the dam and its cascade: the dam's values and, for the dam and each
+        ''' section, its distance and its results. Saved into sPath, so prOtchet_Folder runs first.
+        ''' </summary>
+        Sub prOtchet_GU()
+            prWordNew()
+            prWordLine("Отчет по гидроузлу: " & perName_raschet)
+            prWordLine("Объем водохранилища при НПУ Ww, м3", Ww)
+            prWordLine("Глубина водохранилища при НПУ Hw, м", Hw)
+            prWordLine("Площадь зеркала водохранилища при НПУ Sw, м2", Sw)
+            prWordLine("Ширина водохранилища у плотины Bw, м", Bw)
+            prWordLine("Глубина реки в нижнем бьефе гидроузла Hb0, м", Hb0)
+            prWordLine("Ширина реки в нижнем бьефе гидроузла Bb0, м", Bb0)
+            prWordLine("Скорость течения реки в нижнем бьефе гидроузла Vb0, м/с", Vb0)
+            prWordLine("Глубина водохранилища у плотины в момент разрушения Hp, м", Hp)
+            prWordLine("Степень разрушения гидроузла Ep", Ep)
+            prWordLine("Высота порога прорана P, м", p)
+            prWordLine("Отметка уреза воды водохранилища у плотины Zw, м", Zw)
+            prWordLine()
+            prWordLine("N_stvora", "Lci, км", "Tfi, ч", "Tgi, ч", "Txi, ч", "Hi, м", "Hgi, м", "Zi, м", "Vi, м/с", "Mbi_l, м", "Mbi_p, м")
+            For i As Integer = 0 To NumberOfSect
+                prWordLine(i, If(i = 0, 0, Lci(i - 1)), Tfi(i), Tgi(i), Txi(i), Hi(i), Hgi(i), Zi(i), Vi(i), pMbi_l(i), pMbi_p(i))
+            Next
+            prWordSave("otchet_GU")
+        End Sub
+
+        ''' <summary>
+        ''' The Word twin of prOtchet_Izodats_xls: the same eight tables, titles, codes and captions,
+        ''' from the same frmOutput lists, with the cells of a row tab-separated.
+        ''' </summary>
+        Sub prOtchet_Izodats_doc()
+            Dim pLists(,) As ListView = {{frmOutput.dgvGlubina_l, frmOutput.dgvSkorost_l, frmOutput.dgvOsush_l, frmOutput.dgvOsush_fakt_l}, {frmOutput.dgvGlubina_p, frmOutput.dgvSkorost_p, frmOutput.dgvOsush_p, frmOutput.dgvOsush_fakt_p}}
+            Dim pCode(,) As String = {{"hi_l", "vi_l", "t_osi_ras", "t_osi_fakt"}, {"hi_p", "vi_p", "Tos_p", "Tfz_p"}}
+            Dim pRi() As String = {"Ri_l", "Ri_p"}
+            Dim pBereg() As String = {"Левый берег", "Правый берег"}
+            Dim pNapr() As String = {"левого", "правого"}
+            Dim pTitle() As String = {"Изодата глубины в створе", "Изодата скорости в створе", "Изодата расчётной продолжительности затопления (время завершения осушения поймы реки)", "Изодата фактической продолжительность затопления (время завершения осушения поймы реки)"}
+
+            prWordNew()
+            For b As Integer = 0 To 1
+                Dim pCaption() As String = {"Изодата глубины в створе в направлении " & pNapr(b) & " берега, м", "Изодата скорости течения в направлении " & pNapr(b) & " берега, м/с", pTitle(2) & ", ч", pTitle(3) & ", ч"}
+                prWordLine(pBereg(b))
+                For k As Integer = 0 To 3
+                    prWordLine(pTitle(k))
+                    prWordLine("N_stvora", pCode(b, k), pRi(b))
+                    prWordLine("Номер створа", pCaption(k), "Удаление от форватера в направлении " & pNapr(b) & " берега, м")
+                    For Each pItem As ListViewItem In pLists(b, k).Items
+                        prWordLine(pItem.SubItems(0).Text, pItem.SubItems(1).Text, pItem.SubItems(2).Text)
+                    Next
+                    prWordLine()
+                Next
+            Next
+            prWordSave("Izodats")
+        End Sub
+
+        ''' <summary>
+        ''' Report on section p_nStvor (from 1): its inputs, its contours on both banks and its
+        ''' results, in the section's own folder.
+        ''' </summary>
+        Sub prOt_St_N(ByVal p_nStvor As Integer)
+            Dim k As Integer = p_nStvor - 1
+
+            prOtchet_Folder_MorfosvorN(p_nStvor)
+            prWordNew()
+            prWordLine("Отчет по морфоствору №" & p_nStvor & ": " & perName_raschet)
+            prWordLine("Удаление морфоствора от створа гидроузла Lci, км", Lci(k))
+            prWordLine("Отметка уреза воды Zbi, м", Zbi(k))
+            prWordLine("Глубина реки Hbi, м", Hbi(k))
+            prWordLine("Ширина реки Bbi, м", Bbi(k))
+            prWordLine("Скорость течения реки Vbi, м/с", Vbi(k))
+            prWordLine("Высота бровки левого берега HmLi, м", HmLi(k))
+            prWordLine("Ширина поймы реки слева от фарватера BpLi, м", BpLi(k))
+            prWordLine("Высота бровки правого берега HmRi, м", HmRi(k))
+            prWordLine("Ширина поймы реки справа от фарватера BpRi, м", BpRi(k))
+            prWordLine("Коэффициент геоморфологических условий рельефа Kgm", Kgm(k))
+            prWordLine("Удаление от фарватера z0-" & p_nStvor & "-Л, м", p_z01(k))
+            prWordLine("Удаление от фарватера z0-" & p_nStvor & "-П, м", p_z02(k))
+            prWordLine()
+            prWordLine("Горизонтали левого берега", "Zli, м", "Bli, м")
+            For j As Integer = 0 To NumberOfZli(k) - 1
+                prWordLine(j + 1, Zli(k, j), Bli(k, j))
+            Next
+            prWordLine("Горизонтали правого берега", "Zri, м", "Bri, м")
+            For j As Integer = 0 To NumberOfZri(k) - 1
+                prWordLine(j + 1, Zri(k, j), Bri(k, j))
+            Next
+            prWordLine()
+            prWordLine("Время добегания фронта волны Tfi, ч", Tfi(p_nStvor))
+            prWordLine("Время добегания гребня волны Tgi, ч", Tgi(p_nStvor))
+            prWordLine("Время добегания хвоста волны Txi, ч", Txi(p_nStvor))
+            prWordLine("Глубина затопления Hi, м", Hi(p_nStvor))
+            prWordLine("Высота волны Hgi, м", Hgi(p_nStvor))
+            prWordLine("Максимальная отметка затопления Zi, м", Zi(p_nStvor))
+            prWordLine("Скорость течения Vi, м/с", Vi(p_nStvor))
+            prWordLine("Удаление границы затопления влево Mbi_l, м", pMbi_l(p_nStvor))
+            prWordLine("Удаление границы затопления вправо Mbi_p, м", pMbi_p(p_nStvor))
+            prWordLine("Удаление изолинии глубины 1,5 м влево, м", Hi_1_5(0, k))
+            prWordLine("Удаление изолинии глубины 1,5 м вправо, м", Hi_1_5(1, k))
+            prWordLine("Удаление изолинии глубины 3 м влево, м", Hi_3(0, k))
+            prWordLine("Удаление изолинии глубины 3 м вправо, м", Hi_3(1, k))
+            prWordSave("otchet_Stvor" & p_nStvor)
+        End Sub
+
+        ''' <summary>
+        ''' Saves the schemes that postr_grfProfil(p_nStvor) has drawn as PNG images in the
+        ''' section's folder: the profile, and for a section (not the dam) the H, B and V graphs.
+        ''' </summary>
+        Sub prOtchet_Morfostvor_N(ByVal p_nStvor As Integer)
+            prOtchet_Folder_MorfosvorN(p_nStvor)
+            prSavePng(frmOutput.ZedGraph2, "Stvor" & p_nStvor & "_profil")
+            If p_nStvor > 0 Then
+                prSavePng(frmOutput.grfGubina, "Stvor" & p_nStvor & "_H")
+                prSavePng(frmOutput.grfShirina, "Stvor" & p_nStvor & "_B")
+                prSavePng(frmOutput.grfSkorost, "Stvor" & p_nStvor & "_V")
+            End If
+        End Sub
+
+        Private Sub prSavePng(ByVal pGraph As ZedGraphControl, ByVal pFile As String)
+            ' A FileStream, unlike Image.Save with a file name, takes the backslash paths.
+            Using pStream As New IO.FileStream(sPath & "\" & pFile & "_" & perName_raschet & "_" & pDate_hvost & ".png", IO.FileMode.Create)
+                pGraph.GetImage().Save(pStream, Imaging.ImageFormat.Png)
+            End Using
+        End Sub
+
+        Private Sub prWordNew()
+            WordApp = New Word.Application()
+            WordApp.Visible = False
+            thisDoc = WordApp.Documents.Add()
+            thisRange = thisDoc.Range()
+        End Sub
+
+        ''' <summary>Adds one paragraph, its values tab-separated.</summary>
+        Private Sub prWordLine(ByVal ParamArray pText() As Object)
+            thisRange.InsertAfter(String.Join(vbTab, pText) & vbCrLf)
+        End Sub
+
+        Private Sub prWordSave(ByVal pFile As String)
+            thisDoc.SaveAs(sPath & "\" & pFile & "_" & perName_raschet & "_" & pDate_hvost & ".docx")
+            thisDoc.Close()
+            WordApp.Quit()
+            thisRange = Nothing
+            thisDoc = Nothing
+            WordApp = Nothing
+        End Sub
+
         Sub postr_grfTdob()
 
             Dim zgItem_Tfi As LineItem
@@ -784,6 +929,8 @@ Module modOtchet
                         Messages = Messages & "."
                     End If
                 End If
+
+                frmOutput.txtKatRazr.Text = Messages
 
                 Dim zgItem_Tfi, zgItem_Tf_1, zgItem_dopolnitelnye_stvory As LineItem
 
