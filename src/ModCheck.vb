@@ -368,10 +368,10 @@ Module ModCheck
             ' Skipped when the bank has no contours, since Zli(pN_Stvor, 0) would then be the
             ' default 0.
             If Not NumberOfZli(pN_Stvor) = 0 Then
-                If Zli(pN_Stvor, 0) - Zbi(pN_Stvor) - HmLi(pN_Stvor) < 0 Then Danger_Stvor = Danger_Stvor & vbNewLine & "Левый берег: отметки горизонтали, уреза воды (Zbi= " & Zbi(pN_Stvor).ToString & ") и высоты бровки (HmLi = " & Format(HmLi(pN_Stvor).ToString, "0,00") & ") НЕ СГЛАСОВАНЫ (Zli(0) - Zbi - HmLi)"
+                If Zli(pN_Stvor, 0) - Zbi(pN_Stvor) - HmLi(pN_Stvor) < 0 Then Danger_Stvor = Danger_Stvor & vbNewLine & "Левый берег: отметки горизонтали, уреза воды (Zbi= " & Zbi(pN_Stvor).ToString & ") и высоты бровки (HmLi = " & Format(HmLi(pN_Stvor), "0.00") & ") НЕ СГЛАСОВАНЫ (Zli(0) - Zbi - HmLi)"
             End If
             If Not NumberOfZri(pN_Stvor) = 0 Then
-                If Zri(pN_Stvor, 0) - Zbi(pN_Stvor) - HmRi(pN_Stvor) < 0 Then Danger_Stvor = Danger_Stvor & vbNewLine & "Правый берег: отметки горизонтали, уреза воды (Zbi= " & Zbi(pN_Stvor).ToString & ") и высоты бровки (HmRi = " & Format(HmRi(pN_Stvor).ToString, "0,00") & ") НЕ СГЛАСОВАНЫ (Zri(0) - Zbi - HmRi)"
+                If Zri(pN_Stvor, 0) - Zbi(pN_Stvor) - HmRi(pN_Stvor) < 0 Then Danger_Stvor = Danger_Stvor & vbNewLine & "Правый берег: отметки горизонтали, уреза воды (Zbi= " & Zbi(pN_Stvor).ToString & ") и высоты бровки (HmRi = " & Format(HmRi(pN_Stvor), "0.00") & ") НЕ СГЛАСОВАНЫ (Zri(0) - Zbi - HmRi)"
             End If
             ' For Hp = 5, the section depth Hbi must be below 10.1.
             If Not (2 * Hp > Hbi(pN_Stvor) - 0.1) Then Danger_Stvor = Danger_Stvor & vbNewLine & "Нарушено требование математической модели 2Hp>(Hbi-0.1)." & vbNewLine & "где (Hp = " & Hp.ToString & ") глубина водохранилища у плотины в момент разрушения, (Hbi = " & Hbi(pN_Stvor).ToString & ") глубина реки в районе морфоствора " & (pN_Stvor + 1)
