@@ -17,12 +17,22 @@ Public Class frmOutput
     End Sub
 
     ''' <summary>
+    ''' The eight isoline lists: the left bank's, then the right's, each by kind (depth, speed,
+    ''' computed and actual drying time).
+    ''' </summary>
+    Friend ReadOnly Property IzodatLists() As ListView(,)
+        Get
+            Return New ListView(,) {{dgvGlubina_l, dgvSkorost_l, dgvOsush_l, dgvOsush_fakt_l}, {dgvGlubina_p, dgvSkorost_p, dgvOsush_p, dgvOsush_fakt_p}}
+        End Get
+    End Property
+
+    ''' <summary>
     ''' tabRez_stvor holds one row per N_Stvor (0 for the dam); tabRez_izodat holds the isoline
     ''' rows, N_bereg 0 for the left bank and N_vid 0 to 3 for depth, speed, computed and actual
     ''' drying time.
     ''' </summary>
     Private Sub SubRezultToParam()
-        Dim Lists(,) As ListView = {{dgvGlubina_l, dgvSkorost_l, dgvOsush_l, dgvOsush_fakt_l}, {dgvGlubina_p, dgvSkorost_p, dgvOsush_p, dgvOsush_fakt_p}}
+        Dim Lists(,) As ListView = IzodatLists
         Dim Vid() As String = {"Глубина, м", "Скорость, м/с", "Осушение расч., ч", "Осушение факт., ч"}
         Dim Bereg() As String = {"лев.", "прав."}
         For b As Integer = 0 To 1

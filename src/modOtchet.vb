@@ -594,7 +594,7 @@ Module modOtchet
         ''' from the same frmOutput lists, with the cells of a row tab-separated.
         ''' </summary>
         Sub prOtchet_Izodats_doc()
-            Dim pLists(,) As ListView = {{frmOutput.dgvGlubina_l, frmOutput.dgvSkorost_l, frmOutput.dgvOsush_l, frmOutput.dgvOsush_fakt_l}, {frmOutput.dgvGlubina_p, frmOutput.dgvSkorost_p, frmOutput.dgvOsush_p, frmOutput.dgvOsush_fakt_p}}
+            Dim pLists(,) As ListView = frmOutput.IzodatLists
             Dim pCode(,) As String = {{"hi_l", "vi_l", "t_osi_ras", "t_osi_fakt"}, {"hi_p", "vi_p", "Tos_p", "Tfz_p"}}
             Dim pRi() As String = {"Ri_l", "Ri_p"}
             Dim pBereg() As String = {"Левый берег", "Правый берег"}
