@@ -109,6 +109,8 @@ Module ModCheck
             ReDim pMbi_l(NumberOfSect)
             ReDim pMbi_p(NumberOfSect)
             ReDim Vi(NumberOfSect)
+            ' The contour arrays are sized on the first section that has a row, below.
+            Erase Zli, Zri
             Dim i As Integer
             For i = 0 To NumberOfSect - 1 'FOR 1
                 ' N_Stvor is 1-based in the database, while i is 0-based.
@@ -129,7 +131,7 @@ Module ModCheck
                     HmRi(i) = dbReader.Item("zn_hm2")
                     BpRi(i) = dbReader.Item("zn_bp2")
                     Dim DimMax As Integer
-                    If i = 0 Then
+                    If Zli Is Nothing Then
                         dbCommand1 = New OleDb.OleDbCommand("SELECT MAX([N_Otmetki]) as [MAX] FROM tabOtm_g where Id_rasch=0 and N_bereg=0", dbConnect)
                         dbCommand1.Connection = dbConnect
                         dbReader1 = dbCommand1.ExecuteReader
@@ -150,9 +152,9 @@ Module ModCheck
                         ' at least 1 keeps every column count positive, so index 0 of the contour
                         ' arrays can always be read, even for a section with no contours.
                         If DimMax = 0 Then DimMax = DimMax + 1
-                        ' Sized only once, on the first section, because MAX covers every section
-                        ' of this bank. Each section must have no more contour rows than the
-                        ' largest N_Otmetki, or j would run past the second dimension.
+                        ' Sized only once, on the first section with a row, because MAX covers
+                        ' every section of this bank. Each section must have no more contour rows
+                        ' than the largest N_Otmetki, or j would run past the second dimension.
                         ReDim Zli(NumberOfSect - 1, DimMax - 1)
                         ReDim Bli(NumberOfSect - 1, DimMax - 1)
                         ReDim pHi_l(NumberOfSect - 1, DimMax - 1)
@@ -178,7 +180,7 @@ Module ModCheck
                     dbCommand1.Dispose()
                     dbCommand1 = Nothing
 
-                    If i = 0 Then
+                    If Zri Is Nothing Then
                         dbCommand1 = New OleDb.OleDbCommand("SELECT MAX([N_Otmetki]) as [MAX] FROM tabOtm_g where Id_rasch=0 and N_bereg=1", dbConnect)
                         dbCommand1.Connection = dbConnect
                         dbReader1 = dbCommand1.ExecuteReader

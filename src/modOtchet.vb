@@ -803,21 +803,22 @@ Module modOtchet
                         If Tfi(i - 1) <= 1 And Tfi(i) > 1 Then
                             ' The condition guarantees Tfi(i) > 1 ≥ Tfi(i - 1), so the divisor is
                             ' positive. Tfi(i) belongs to distance Lci(i - 1), so the previous
-                            ' section lies at Lci(i - 2). Worked example: sections at 10 and 14 km
-                            ' with front times 0.8 and 1.2 h give a fraction of (1.2 - 1)/(1.2 -
-                            ' 0.8) = 0.5, so pGr_1 = 14 - 0.5·4 = 12 km.
-                            pGr_1 = Lci(i - 1) - ((Tfi(i) - 1) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - Lci(i - 2))
+                            ' section lies at Lci(i - 2), or at the dam (0 km) for i = 1. Worked
+                            ' example: sections at 10 and 14 km with front times 0.8 and 1.2 h give
+                            ' a fraction of (1.2 - 1)/(1.2 - 0.8) = 0.5, so pGr_1 = 14 - 0.5·4 = 12
+                            ' km.
+                            pGr_1 = Lci(i - 1) - ((Tfi(i) - 1) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                             If Hgi(i) > Hgi(i - 1) Then
                                 pHi_Gr_1 = Hgi(i) - ((Tfi(i) - 1) / (Tfi(i) - Tfi(i - 1))) * (Hgi(i) - Hgi(i - 1))
                             Else
-                                pHi_Gr_1 = Hgi(i - 1) - ((Tfi(i) - 1) / (Tfi(i) - Tfi(i - 1))) * (Hgi(i - 1) - Hgi(i))
+                                pHi_Gr_1 = Hgi(i) + ((Tfi(i) - 1) / (Tfi(i) - Tfi(i - 1))) * (Hgi(i - 1) - Hgi(i))
                             End If
 
                             ' prDelta(0) becomes True when the band pGr_1·(1 - Delta) still lies
                             ' beyond the previous section, so no section falls inside it. With
                             ' pGr_1 = 12 km and Delta = 0.1, the band starts at 10.8 km; that is
                             ' beyond a section at 10 km, so extra sections are recommended.
-                            If pGr_1 - pGr_1 * Delta <= Lci(i - 2) Then
+                            If pGr_1 - pGr_1 * Delta <= If(i = 1, 0, Lci(i - 2)) Then
                                 prDelta(0) = False
                             Else
                                 prDelta(0) = True
@@ -1144,7 +1145,7 @@ Module modOtchet
                         ' If several intervals contain the chosen time, the last one wins. If none
                         ' does, don_tos(1) stays 0 and the front line is drawn at x = 0.
                         If Tfi(i - 1) <= don_tos(0) And Tfi(i) > don_tos(0) Then
-                            don_tos(1) = Lci(i - 1) - ((Tfi(i) - don_tos(0)) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - Lci(i - 2))
+                            don_tos(1) = Lci(i - 1) - ((Tfi(i) - don_tos(0)) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                         End If
                     Next
 
@@ -1225,13 +1226,13 @@ Module modOtchet
                         ' This is the same interpolation as for the 1-hour line. Each condition
                         ' guarantees that Tfi(i) exceeds Tfi(i - 1), so the divisor is positive.
                         If Tfi(i - 1) <= 1.5 And Tfi(i) > 1.5 Then
-                            pGr_15 = Lci(i - 1) - ((Tfi(i) - 1.5) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - Lci(i - 2))
+                            pGr_15 = Lci(i - 1) - ((Tfi(i) - 1.5) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                         End If
                         If Tfi(i - 1) <= 4 And Tfi(i) > 4 Then
-                            pGr_4 = Lci(i - 1) - ((Tfi(i) - 4) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - Lci(i - 2))
+                            pGr_4 = Lci(i - 1) - ((Tfi(i) - 4) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                         End If
                         If Tfi(i - 1) <= 5 And Tfi(i) > 5 Then
-                            pGr_5 = Lci(i - 1) - ((Tfi(i) - 5) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - Lci(i - 2))
+                            pGr_5 = Lci(i - 1) - ((Tfi(i) - 5) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                         End If
 
                         list_Tfi.Add(Lci(i - 1), Tfi(i))
@@ -2066,6 +2067,7 @@ Module modOtchet
                 .AxisChange()
 
                 .Invalidate()
+                con.Close()
 
             End With
 

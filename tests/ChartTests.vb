@@ -34,11 +34,12 @@ Public Class ChartTests
         Assert.Equal("0;0 5;0,4 12;1,2 25;3 40;6", Points(Output.ZedGraph1, "фронт волны Тфi"))
         Assert.Equal("0;5 5;8 12;12 25;20 40;30", Points(Output.ZedGraph1, "хвост волны Тхi"))
 
-        ' The front passes 1 h between 5 km (0,4 h) and 12 km (1,2 h).
+        ' The front passes 1 h between 5 km (0,4 h) and 12 km (1,2 h), where the wave falls from
+        ' 6 to 5 m: a quarter of the way back from 12 km it is 5,25 m high.
         Assert.Equal(10.25, pGr_1, 9)
-        Assert.Equal(5.75, pHi_Gr_1, 9)
+        Assert.Equal(5.25, pHi_Gr_1, 9)
         Assert.Equal({True, True}, prDelta)
-        Assert.Equal("Зона катастрофических разрушений на удалении 10,250км (10250 м): высота волны на линии добегания 1 час составляет 5,75 м." &
+        Assert.Equal("Зона катастрофических разрушений на удалении 10,250км (10250 м): высота волны на линии добегания 1 час составляет 5,25 м." &
                      " Для уточнения высоты волны в границах зоны добегания 1 часа рекомендуется ввести дополнительные створы на удалениях от 9,225км (9225 м) до 10,250км (10250 м)" &
                      " и от 10,250км (10250 м) до 11,275км (11275 м).", Output.txtKatRazr.Text)
 
@@ -69,6 +70,27 @@ Public Class ChartTests
     End Sub
 
     <Fact>
+    Sub FrontPassingBeforeTheFirstSection_IsPlacedFromTheDam()
+        ' The front takes 6 h to the first section at 12 km: 1 h at 2 km, 1,5 h at 3 km, 4 h at
+        ' 8 km and 5 h at 10 km.
+        NumberOfSect = 3
+        Lci = {12.0, 14, 20}
+        Tfi = {0, 6, 7, 8}
+        Hgi = {8, 2, 1.5, 1}
+        Delta = 0.1
+        Dim Otchet As New clsOtchet
+        Otchet.postr_grfZon_kat_razr()
+        Otchet.postr_grfTdob_zon()
+
+        Assert.Equal(2.0, pGr_1, 9)
+        Assert.Equal(7.0, pHi_Gr_1, 9)
+        Assert.Equal({True, True}, prDelta)
+        Assert.Equal("0;1,5 3;1,5", Points(Forms.frmOutput.ZedGraph11, "I - экстренная_"))
+        Assert.Equal("3;4 8;4", Points(Forms.frmOutput.ZedGraph11, "II - заблаговременная"))
+        Assert.Equal("8;4 10;4", Points(Forms.frmOutput.ZedGraph11, "III - при непосредственной угрозе"))
+    End Sub
+
+    <Fact>
     Sub Zones_OutlineEachTickedZoneAndTheFrontAtTheTimeGiven()
         Dim Output As frmOutput = OpenExample()
         Output.tabMain.SelectedTab = Output.tabZone
@@ -90,6 +112,11 @@ Public Class ChartTests
         Output.btnZone.PerformClick()
         Assert.Null(Output.grafZone.GraphPane.CurveList("зона ВЗМ"))
         Assert.Equal("32,5;-314,5 32,5;297,5", Points(Output.grafZone, "подход фронта на 4,500 ч"))
+
+        ' 0,2 h lies between the dam (0 h) and 5 km (0,4 h).
+        Output.txtfrnVP.Text = "0,2"
+        Output.btnZone.PerformClick()
+        Assert.Equal("2,5;-314,5 2,5;297,5", Points(Output.grafZone, "подход фронта на 0,200 ч"))
     End Sub
 
     <Fact>

@@ -41,6 +41,18 @@ Public Class CheckTests
     End Sub
 
     <Fact>
+    Sub Load_FirstSectionWithoutARowIsStillChecked()
+        Make(Dam(2), "INSERT INTO tabRiver_station_zn VALUES (0,2,12,103,2.5,90,0.9,1.5,55,1.3,41,46,1.8,52);",
+             "INSERT INTO tabOtm_g VALUES (0,2,0,1,106,120),(0,2,0,2,109,250),(0,2,0,3,113,400);")
+        Dim Load As New ClsRiverCheck2
+        Dim Check As New ClsSectOfRiverCheck2
+
+        Assert.Equal({106.0, 109, 113}, {Zli(1, 0), Zli(1, 1), Zli(1, 2)})
+        Assert.Contains("ВНИМАНИЕ! Ошибки по 1 - створу:", Forms.frmInput.txtProverka.Text)
+        Assert.Contains("Удаление морфоствора (Lci = 0) от створа гидроузла не должно быть равно 0", Forms.frmInput.txtProverka.Text)
+    End Sub
+
+    <Fact>
     Sub Input_ShowsEachFaultDamFirstThenSectionsThenCascade()
         ' Ww = 0; section 1 lies below section 2 (Lci falls) and its left bank has two contours;
         ' section 2's first right contour is at the water edge.
