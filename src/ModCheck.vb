@@ -265,7 +265,7 @@ Module ModCheck
 
             ' For Hp = 8, Hb0 must exceed 3.0. The message suggests Hp * 0.376 = 3.008, just above
             ' that limit.
-            If Not (Hb0 / Hp > 0.375) Then Danger_Stvor = Danger_Stvor & vbNewLine & "Условие Hb0/Hp > 0.375 (Hb0 = " & Hb0.ToString & ", Hp = " & Format(Hp, "0.00").ToString & ") не выполняется! Происходит разрыв гидро потока. Рекомендуем уточнить значение Hb0, которое должно быть не менее Hp*0.376=" & Format(Hp * 0.376, "0.000") & " м, а первый створ назначить как можно ближе к ГУ с реальной глубиной" & ChrW(160) & "реки" & ChrW(160) & "Hb(1)."
+            If Not (Hb0 / Hp > 0.375) Then Danger_Stvor = Danger_Stvor & vbNewLine & "Условие Hb0/Hp > 0.375 (Hb0 = " & Hb0.ToString & ", Hp = " & Format(Hp, "0.00") & ") не выполняется! Происходит разрыв гидро потока. Рекомендуем уточнить значение Hb0, которое должно быть не менее Hp*0.376=" & Format(Hp * 0.376, "0.000") & " м, а первый створ назначить как можно ближе к ГУ с реальной глубиной" & ChrW(160) & "реки" & ChrW(160) & "Hb(1)."
             If Not (Hp - p > 0) Then Danger_Stvor = Danger_Stvor & vbNewLine & "Глубина водохранилища у плотины на момент разрушения Hp = " & Hp.ToString & " должна быть больше высоты порога бреши P= " & p.ToString
 
             If Not Ww = 0 Then 'Коэф для ВОДОХРАНИЛИЩА

@@ -82,7 +82,7 @@ Module modOtchet
                 ' an existing folder raises no error.
                 My.Computer.FileSystem.CreateDirectory(sPath)
             Catch ex As Exception
-                MsgBox(ex.Message.ToString & ". Для набора данных " & Chr(34) & perName_raschet & Chr(34) & " нельзя создать именную папку для сохранения отчетов (см. инструкцию)! Переименуйте набор данных!")
+                MsgBox(ex.Message & ". Для набора данных " & Chr(34) & perName_raschet & Chr(34) & " нельзя создать именную папку для сохранения отчетов (см. инструкцию)! Переименуйте набор данных!")
                 ' On failure the folder is not opened.
                 Exit Sub
             End Try
@@ -104,7 +104,7 @@ Module modOtchet
             Try
                 My.Computer.FileSystem.CreateDirectory(sPath)
             Catch ex As Exception
-                MsgBox(ex.Message.ToString & ". Для набора данных " & Chr(34) & perName_raschet & Chr(34) & " нельзя создать именную папку для сохранения отчетов (см. инструкцию)! Переименуйте набор данных!")
+                MsgBox(ex.Message & ". Для набора данных " & Chr(34) & perName_raschet & Chr(34) & " нельзя создать именную папку для сохранения отчетов (см. инструкцию)! Переименуйте набор данных!")
                 Exit Sub
             End Try
 
@@ -264,7 +264,7 @@ Module modOtchet
                 ' A count of 0 gives the loop 0 To -1, so no rows are written. Each item must have
                 ' at least three subitems, otherwise SubItems(2) throws
                 ' ArgumentOutOfRangeException.
-                For j As Integer = 0 To CInt(frmOutput.dgvGlubina_l.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvGlubina_l.Items.Count - 1
                     .Cells(i, 1) = frmOutput.dgvGlubina_l.Items(j).SubItems(0).Text
                     .Cells(i, 2) = frmOutput.dgvGlubina_l.Items(j).SubItems(1).Text
                     .Cells(i, 3) = frmOutput.dgvGlubina_l.Items(j).SubItems(2).Text
@@ -288,7 +288,7 @@ Module modOtchet
                 ' each border range ends at its own last row.
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvSkorost_l.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvSkorost_l.Items.Count - 1
                     .Cells(i, 5) = frmOutput.dgvSkorost_l.Items(j).SubItems(0).Text
                     .Cells(i, 6) = frmOutput.dgvSkorost_l.Items(j).SubItems(1).Text
                     .Cells(i, 7) = frmOutput.dgvSkorost_l.Items(j).SubItems(2).Text
@@ -307,7 +307,7 @@ Module modOtchet
 
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvOsush_l.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvOsush_l.Items.Count - 1
                     .Cells(i, 9) = frmOutput.dgvOsush_l.Items(j).SubItems(0).Text
                     .Cells(i, 10) = frmOutput.dgvOsush_l.Items(j).SubItems(1).Text
                     .Cells(i, 11) = frmOutput.dgvOsush_l.Items(j).SubItems(2).Text
@@ -326,7 +326,7 @@ Module modOtchet
 
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvOsush_fakt_l.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvOsush_fakt_l.Items.Count - 1
                     .Cells(i, 13) = frmOutput.dgvOsush_fakt_l.Items(j).SubItems(0).Text
                     .Cells(i, 14) = frmOutput.dgvOsush_fakt_l.Items(j).SubItems(1).Text
                     .Cells(i, 15) = frmOutput.dgvOsush_fakt_l.Items(j).SubItems(2).Text
@@ -476,7 +476,7 @@ Module modOtchet
                 ' codes in row 3 differ.
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvGlubina_p.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvGlubina_p.Items.Count - 1
                     .Cells(i, 1) = frmOutput.dgvGlubina_p.Items(j).SubItems(0).Text
                     .Cells(i, 2) = frmOutput.dgvGlubina_p.Items(j).SubItems(1).Text
                     .Cells(i, 3) = frmOutput.dgvGlubina_p.Items(j).SubItems(2).Text
@@ -494,7 +494,7 @@ Module modOtchet
 
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvSkorost_p.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvSkorost_p.Items.Count - 1
                     .Cells(i, 5) = frmOutput.dgvSkorost_p.Items(j).SubItems(0).Text
                     .Cells(i, 6) = frmOutput.dgvSkorost_p.Items(j).SubItems(1).Text
                     .Cells(i, 7) = frmOutput.dgvSkorost_p.Items(j).SubItems(2).Text
@@ -513,7 +513,7 @@ Module modOtchet
 
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvOsush_p.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvOsush_p.Items.Count - 1
                     .Cells(i, 9) = frmOutput.dgvOsush_p.Items(j).SubItems(0).Text
                     .Cells(i, 10) = frmOutput.dgvOsush_p.Items(j).SubItems(1).Text
                     .Cells(i, 11) = frmOutput.dgvOsush_p.Items(j).SubItems(2).Text
@@ -532,7 +532,7 @@ Module modOtchet
 
                 i = 5
 
-                For j As Integer = 0 To CInt(frmOutput.dgvOsush_fakt_p.Items.Count.ToString) - 1
+                For j As Integer = 0 To frmOutput.dgvOsush_fakt_p.Items.Count - 1
                     .Cells(i, 13) = frmOutput.dgvOsush_fakt_p.Items(j).SubItems(0).Text
                     .Cells(i, 14) = frmOutput.dgvOsush_fakt_p.Items(j).SubItems(1).Text
                     .Cells(i, 15) = frmOutput.dgvOsush_fakt_p.Items(j).SubItems(2).Text
@@ -1777,7 +1777,7 @@ Module modOtchet
             End If
 
             With frmOutput.ZedGraph2
-                .GraphPane.Title.Text = "Графические результаты: морфоствор №" & CStr(p_nStvor)
+                .GraphPane.Title.Text = "Графические результаты: морфоствор №" & p_nStvor
                 .GraphPane.XAxis.Title.Text = "Расстояние от фарватера реки (" & Chr(34) & "0" & Chr(34) & " - фарватер, " & Chr(34) & "-" & Chr(34) & " - влево, " & Chr(34) & "+" & Chr(34) & " - вправо), м"
                 .GraphPane.YAxis.Title.Text = "Балтийская система высот (БСВ), м"
                 .IsShowPointValues = False
@@ -1947,7 +1947,7 @@ Module modOtchet
                 zgItem_Hi_p.Line.Width = 3
                 zgItem_Hi_p_1.Line.Width = 3
 
-                .GraphPane.Title.Text = "Графические результаты, H=f(T): морфоствор №" & CStr(p_nStvor)
+                .GraphPane.Title.Text = "Графические результаты, H=f(T): морфоствор №" & p_nStvor
                 .GraphPane.XAxis.Title.Text = "Т, ч"
                 .GraphPane.YAxis.Title.Text = "Н, м"
                 .IsShowPointValues = True
@@ -2053,7 +2053,7 @@ Module modOtchet
                 zgItem_Bi_l_1_2.Line.Style = Drawing2D.DashStyle.DashDot
                 zgItem_Bi_l_1_2.Line.IsSmooth = True
 
-                .GraphPane.Title.Text = "Графические результаты, B=f(T): морфоствор №" & CStr(p_nStvor)
+                .GraphPane.Title.Text = "Графические результаты, B=f(T): морфоствор №" & p_nStvor
                 .GraphPane.XAxis.Title.Text = "Т, ч"
                 .GraphPane.YAxis.Title.Text = "B, м"
                 .IsShowPointValues = True
@@ -2167,7 +2167,7 @@ Module modOtchet
                 zgItem_Vi_l_1_1.Line.Width = 3
                 zgItem_Vi_l_1_2.Line.Width = 3
 
-                .GraphPane.Title.Text = "Графические результаты, V=f(T): морфоствор №" & CStr(p_nStvor)
+                .GraphPane.Title.Text = "Графические результаты, V=f(T): морфоствор №" & p_nStvor
                 .GraphPane.XAxis.Title.Text = "Т, ч"
                 .GraphPane.YAxis.Title.Text = "V, м/с"
                 .IsShowPointValues = True
