@@ -10,8 +10,7 @@ Module ModCheck
         End Sub
 
         Private Sub SubDtInputSectIToParam0()
-            Dim dbConnect As New OleDb.OleDbConnection
-            dbConnect = New OleDb.OleDbConnection(perConStr)
+            Dim dbConnect As New OleDb.OleDbConnection(perConStr)
             If dbConnect.State = ConnectionState.Closed Then
                 dbConnect.Open()
             End If
@@ -65,8 +64,7 @@ Module ModCheck
         End Sub
 
         Private Sub SubDtInputSectIToParam()
-            Dim dbConnect As New OleDb.OleDbConnection
-            dbConnect = New OleDb.OleDbConnection(perConStr)
+            Dim dbConnect As New OleDb.OleDbConnection(perConStr)
             If dbConnect.State = ConnectionState.Closed Then
                 dbConnect.Open()
             End If
@@ -151,7 +149,7 @@ Module ModCheck
                         ' MAX is NULL when the bank has no contour rows at all. Forcing DimMax to
                         ' at least 1 keeps every column count positive, so index 0 of the contour
                         ' arrays can always be read, even for a section with no contours.
-                        If DimMax = 0 Then DimMax = DimMax + 1
+                        If DimMax = 0 Then DimMax = 1
                         ' Sized only once, on the first section with a row, because MAX covers
                         ' every section of this bank. Each section must have no more contour rows
                         ' than the largest N_Otmetki, or j would run past the second dimension.
@@ -195,7 +193,7 @@ Module ModCheck
                         dbCommand1 = Nothing
                         dbReader1.Close()
                         dbReader1 = Nothing
-                        If DimMax = 0 Then DimMax = DimMax + 1
+                        If DimMax = 0 Then DimMax = 1
                         ReDim Zri(NumberOfSect - 1, DimMax - 1)
                         ReDim Bri(NumberOfSect - 1, DimMax - 1)
                         ReDim pHi_p(NumberOfSect - 1, DimMax - 1)

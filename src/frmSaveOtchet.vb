@@ -107,7 +107,6 @@ Public Class frmSaveOtchet
             CheckBox5.Checked = True
             CheckBox6.Checked = True
             btnOtchet.Enabled = True
-            btnOtchet.Enabled = True
         Else
             ' Each of these raises that box's CheckedChanged, and the last one disables btnOtchet.
             CheckBox2.Checked = False
@@ -115,7 +114,6 @@ Public Class frmSaveOtchet
             CheckBox4.Checked = False
             CheckBox5.Checked = False
             CheckBox6.Checked = False
-            btnOtchet.Enabled = False
             btnOtchet.Enabled = False
         End If
     End Sub

@@ -13,26 +13,11 @@ Module modOtchet
     ''' </summary>
     Public Class clsOtchet
 
-        ''' <summary>
-        ''' A VB array bound is the upper index, so this holds NumberOfSect + 1 elements. Its size
-        ''' is fixed when the object is created.
-        ''' </summary>
-        Private cfi() As Double = New Double(NumberOfSect) {}
-
-        Private con As OleDbConnection = New OleDbConnection()
-        Private SqlCom As OleDbCommand
-        Private query As String
-        Private acsdr As OleDbDataReader
-        Private SqlCom1 As OleDbCommand
-        Private query1 As String
-        Private acsdr1 As OleDbDataReader
-        Private pId_stvor() As Double
+        Private con As OleDbConnection
 
         Dim WordApp As Word.Application
-        Dim thisDoc, thisDoc1 As Word.Document
+        Dim thisDoc As Word.Document
         Dim thisRange As Word.Range
-
-        Dim i As Integer
 
         Dim sPath As String
         Dim pDate_hvost As String
@@ -713,7 +698,6 @@ Module modOtchet
             Dim zgItem_Tfi As LineItem
             Dim zgItem_Tgi As LineItem
             Dim zgItem_Txi As LineItem
-            Dim sLineArr() As LineItem
 
             Dim i As Integer
 
@@ -750,8 +734,6 @@ Module modOtchet
                 zgItem_Tgi = .GraphPane.AddCurve("гребень волны Тгi", list_Tgi, Color.Red, SymbolType.XCross)
                 zgItem_Txi = .GraphPane.AddCurve("хвост волны Тхi", list_Txi, Color.Green, SymbolType.XCross)
 
-                ReDim sLineArr(NumberOfSect)
-
                 zgItem_Tfi.Line.Width = 3
                 zgItem_Tgi.Line.Width = 3
                 zgItem_Txi.Line.Width = 3
@@ -779,7 +761,6 @@ Module modOtchet
         Sub postr_grfZon_kat_razr()
 
             Dim i As Integer
-            Dim sLineArr() As LineItem
             Dim Messages As String
 
             With frmOutput.grafZone
@@ -888,7 +869,6 @@ Module modOtchet
                 If pHi_Gr_1 > 3 Then
 
                     Dim xArrow, yArrow, x1, x2 As Double
-                    Dim list_GrSkrRazr As New PointPairList()
 
                     'рисую стрелки снизу вверх от нижнего бьефа
 
@@ -902,9 +882,6 @@ Module modOtchet
                     Dim Arrow_I As New ArrowObj(x1, x2, xArrow, yArrow)
                     Arrow_I.Line.Color = Color.Red
                     .GraphPane.GraphObjList.Add(Arrow_I)
-
-                    list_GrSkrRazr.Add(0, 1)
-                    list_GrSkrRazr.Add(pGr_1, 1)
 
                     'Выводим в текстовой зоне результат
                     Messages = "Зона катастрофических разрушений на удалении " & Format(pGr_1, "0.000") & "км (" & Format(pGr_1 * 1000, "0") & " м): " & "высота волны на линии добегания 1 час составляет " & Format(pHi_Gr_1, "0.00") & " м."
@@ -942,8 +919,6 @@ Module modOtchet
                 zgItem_dopolnitelnye_stvory = .GraphPane.AddCurve("рекомендуемые дополнительные створы", list_DeltaPlus_1, Color.Orange, SymbolType.VDash)
 
                 .GraphPane.Legend.Border.IsVisible = False
-
-                ReDim sLineArr(NumberOfSect)
 
                 zgItem_Tfi.Line.Width = 3
 
@@ -1195,7 +1170,6 @@ Module modOtchet
 
             Dim zgItem_Tfi As LineItem
             Dim zgItem_I_zona, zgItem_II_zona, zgItem_III_zona As LineItem
-            Dim sLineArr() As LineItem
 
             Dim i As Integer
 
@@ -1457,8 +1431,6 @@ Module modOtchet
                 End If
                 .GraphPane.Legend.Border.IsVisible = False
 
-                ReDim sLineArr(NumberOfSect)
-
                 zgItem_Tfi.Line.Width = 3
 
                 .GraphPane.XAxis.Scale.Min = 0
@@ -1512,11 +1484,6 @@ Module modOtchet
             Dim don_r_tos, otmetWZ, otmetDnoLeBer, otmetDnoPrBer, otmetDnaV_NB As Double
             Dim otmetWL, uzWL_L, otmetWR, uzWL_R As Double
             Dim uzWL_GP, uzWL_NB_Io As Double
-
-            ' Graf обращение к точке на форме
-            Dim gd As ZedGraph.ZedGraphControl
-
-            gd = frmOutput.ZedGraph2
 
             otmetDnaV_NB = Zi(p_nStvor)
 
@@ -1844,7 +1811,6 @@ Module modOtchet
         ''' </summary>
         Private Sub postr_grfGubina(ByVal p_nStvor As Integer)
 
-            Dim list_i As New PointPairList()
             Dim list_Hi_l As New PointPairList()
             Dim list_Hi_p As New PointPairList()
             Dim list_Hi_l_1 As New PointPairList()

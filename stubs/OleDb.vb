@@ -8,9 +8,6 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Friend ReadOnly Sqlite As New SqliteConnection()
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal connectionString As String)
             Dim Builder As New Common.DbConnectionStringBuilder()
             Builder.ConnectionString = connectionString
