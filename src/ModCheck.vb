@@ -240,13 +240,13 @@ Module ModCheck
         Private Sub SubDataIsConsist2()
             ' Or evaluates every term, so this is just a flag for whether any main value is zero.
             ' Each zero value still gets its own line below.
-            Dim IsBepp As Boolean = (Ww = 0 Or Hw = 0 Or Sw = 0 Or Bw = 0 Or Hb0 = 0 Or Bb0 = 0 Or Vb0 = 0 Or Hp = 0 Or Ep = 0 Or p = 0)
+            Dim IsAnyZero As Boolean = (Ww = 0 Or Hw = 0 Or Sw = 0 Or Bw = 0 Or Hb0 = 0 Or Bb0 = 0 Or Vb0 = 0 Or Hp = 0 Or Ep = 0 Or p = 0)
             ' The check box is cleared here, so the dam errors always come first. The per-section
             ' and cascade messages are appended after them.
             Danger_Stvor = ""
             frmInput.txtProverka.Text = ""
 
-            If IsBepp = True Then
+            If IsAnyZero = True Then
                 ' This first line assigns rather than appends, which is fine because Danger_Stvor
                 ' was reset just above.
                 If Ww = 0 Then Danger_Stvor = vbNewLine & "Ошибка ввода объема водохранилища: Ww = 0" & vbNewLine
