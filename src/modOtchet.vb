@@ -81,7 +81,7 @@ Module modOtchet
         ''' Like prOtchet_Folder, but the folder name also carries the section number, so reports
         ''' for a single section are kept apart.
         ''' </summary>
-        Sub prOtchet_Folder_MorfosvorN(ByVal p_nStvor As Integer)
+        Sub prOtchet_Folder_MorfostvorN(ByVal p_nStvor As Integer)
 
             pDate_hvost = Now.Day & "." & Now.Month & "." & Now.Year & " " & Now.Hour & "." & Now.Minute
             sPath = Application.StartupPath & "\otchet\" & perName_raschet & "\" & perName_raschet & "_МорфостворN" & p_nStvor & " " & pDate_hvost
@@ -101,7 +101,7 @@ Module modOtchet
         ''' Writes eight isoline tables from frmOutput's lists into a workbook with two sheets,
         ''' "Левый берег" and "Правый берег". Each sheet holds four three-column tables at A–C, E–G,
         ''' I–K and M–O, separated by the empty columns D, H and L. sPath and pDate_hvost must
-        ''' already be set by prOtchet_Folder or prOtchet_Folder_MorfosvorN, because the file is
+        ''' already be set by prOtchet_Folder or prOtchet_Folder_MorfostvorN, because the file is
         ''' saved into that folder with that timestamp.
         ''' </summary>
         Sub prOtchet_Izodats_xls()
@@ -610,7 +610,7 @@ Module modOtchet
         Sub prOt_St_N(ByVal p_nStvor As Integer)
             Dim k As Integer = p_nStvor - 1
 
-            prOtchet_Folder_MorfosvorN(p_nStvor)
+            prOtchet_Folder_MorfostvorN(p_nStvor)
             prWordNew()
             prWordLine("Отчет по морфоствору №" & p_nStvor & ": " & perName_raschet)
             prWordLine("Удаление морфоствора от створа гидроузла Lci, км", Lci(k))
@@ -656,7 +656,7 @@ Module modOtchet
         ''' section's folder: the profile, and for a section (not the dam) the H, B and V graphs.
         ''' </summary>
         Sub prOtchet_Morfostvor_N(ByVal p_nStvor As Integer)
-            prOtchet_Folder_MorfosvorN(p_nStvor)
+            prOtchet_Folder_MorfostvorN(p_nStvor)
             prSavePng(frmOutput.ZedGraph2, "Stvor" & p_nStvor & "_profil")
             If p_nStvor > 0 Then
                 prSavePng(frmOutput.grfGubina, "Stvor" & p_nStvor & "_H")
@@ -1099,7 +1099,7 @@ Module modOtchet
 
                 End If
 
-                Dim don_tos(1) As Double
+                Dim pFront(1) As Double
 
 
                 ' This branch runs only when the front reaches the last section in under 1.5 h and
@@ -1108,19 +1108,19 @@ Module modOtchet
                 ' other spelling, such as "1.5", goes to the Else branch.
                 If Tfi(NumberOfSect) < 1.5 And frmOutput.txtfrnVP.Text = "1,5" Then
                     frmOutput.txtfrnVP.Text = Format(Tfi(NumberOfSect), "0.000")
-                    don_tos(0) = Tfi(NumberOfSect)
-                    don_tos(1) = Lci(NumberOfSect - 1)
+                    pFront(0) = Tfi(NumberOfSect)
+                    pFront(1) = Lci(NumberOfSect - 1)
                 Else
 
                     ' Option Strict Off converts the text with the current culture. Non-numeric
                     ' input throws InvalidCastException.
-                    don_tos(0) = frmOutput.txtfrnVP.Text
+                    pFront(0) = frmOutput.txtfrnVP.Text
 
                     For i = 1 To NumberOfSect Step +1
                         ' If several intervals contain the chosen time, the last one wins. If none
-                        ' does, don_tos(1) stays 0 and the front line is drawn at x = 0.
-                        If Tfi(i - 1) <= don_tos(0) And Tfi(i) > don_tos(0) Then
-                            don_tos(1) = Lci(i - 1) - ((Tfi(i) - don_tos(0)) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
+                        ' does, pFront(1) stays 0 and the front line is drawn at x = 0.
+                        If Tfi(i - 1) <= pFront(0) And Tfi(i) > pFront(0) Then
+                            pFront(1) = Lci(i - 1) - ((Tfi(i) - pFront(0)) / (Tfi(i) - Tfi(i - 1))) * (Lci(i - 1) - If(i = 1, 0, Lci(i - 2)))
                         End If
                     Next
 
@@ -1128,10 +1128,10 @@ Module modOtchet
 
                 ' The front line spans from -pMaxY(1) to pMaxY(0), so it must be built after the
                 ' zone loops have set those extents.
-                list_Tfi.Add(don_tos(1), -pMaxY(1))
-                list_Tfi.Add(don_tos(1), pMaxY(0))
+                list_Tfi.Add(pFront(1), -pMaxY(1))
+                list_Tfi.Add(pFront(1), pMaxY(0))
 
-                zgItem_Tfi = .GraphPane.AddCurve("подход фронта на " & Format(don_tos(0), "0.000") & " ч", list_Tfi, Color.Blue, SymbolType.XCross)
+                zgItem_Tfi = .GraphPane.AddCurve("подход фронта на " & Format(pFront(0), "0.000") & " ч", list_Tfi, Color.Blue, SymbolType.XCross)
 
                 'Вертикальные линии - створы
                 'Линия дна бассейна
@@ -1481,14 +1481,14 @@ Module modOtchet
 
             Dim pDelta_X As Double
 
-            Dim don_r_tos, otmetWZ, otmetDnoLeBer, otmetDnoPrBer, otmetDnaV_NB As Double
-            Dim otmetWL, uzWL_L, otmetWR, uzWL_R As Double
-            Dim uzWL_GP, uzWL_NB_Io As Double
+            Dim pZbi, pHbi, pZ0L, pZ0R, pZi As Double
+            Dim pHmL, pBpL, pHmR, pBpR As Double
+            Dim pMbL, pMbR As Double
 
-            otmetDnaV_NB = Zi(p_nStvor)
+            pZi = Zi(p_nStvor)
 
-            uzWL_GP = pMbi_l(p_nStvor)
-            uzWL_NB_Io = pMbi_p(p_nStvor)
+            pMbL = pMbi_l(p_nStvor)
+            pMbR = pMbi_p(p_nStvor)
 
             ' Section 0 is drawn from the dam parameters and hides tabGrafStvor2. Any other
             ' section shows that tab again at index 1 and also redraws the H, B and V graphs.
@@ -1547,8 +1547,8 @@ Module modOtchet
 
                     ' The maximum level line runs from -pMbi_l to +pMbi_p, matching the axis
                     ' convention where left is negative and right is positive.
-                    pList_WL.Add(-uzWL_GP, otmetDnaV_NB)
-                    pList_WL.Add(uzWL_NB_Io, otmetDnaV_NB)
+                    pList_WL.Add(-pMbL, pZi)
+                    pList_WL.Add(pMbR, pZi)
 
                     .GraphPane.CurveList.Clear()
 
@@ -1556,7 +1556,7 @@ Module modOtchet
 
                     zgItem_Brovki = .GraphPane.AddCurve("", pListBrovki, Color.Blue, SymbolType.Default)
                     zgItem_Drp = .GraphPane.AddCurve("Отметка уреза воды водохранилища у плотины Zв " + Format((Zw), "0.0") + " м", pList_Drp, Color.Red, SymbolType.XCross)
-                    Dim zgItem_Maxvoda As LineItem = .GraphPane.AddCurve("Максимальная отметка затопления " + Format((otmetDnaV_NB), "0.0") + " м", pList_WL, Color.Purple, SymbolType.XCross)
+                    Dim zgItem_Maxvoda As LineItem = .GraphPane.AddCurve("Максимальная отметка затопления " + Format(pZi, "0.0") + " м", pList_WL, Color.Purple, SymbolType.XCross)
                     zgItem_Voda = .GraphPane.AddCurve("Отметка уреза воды в Нижнем бьфе " + Format((Zw - Hp + Hb0), "0.0") + " м", pListVoda, Color.Green, SymbolType.XCross)
 
 
@@ -1611,32 +1611,32 @@ Module modOtchet
                     Next k
 
                     ' Наиболее понижение зоны - ось потока Y 
-                    don_r_tos = Zbi(p_nStvor - 1)
-                    otmetWZ = Hbi(p_nStvor - 1)
+                    pZbi = Zbi(p_nStvor - 1)
+                    pHbi = Hbi(p_nStvor - 1)
 
-                    otmetDnoLeBer = p_z01(p_nStvor - 1)
-                    otmetDnoPrBer = p_z02(p_nStvor - 1)
+                    pZ0L = p_z01(p_nStvor - 1)
+                    pZ0R = p_z02(p_nStvor - 1)
 
                     'зеленые створы у изолиний
-                    otmetWL = HmLi(p_nStvor - 1)
-                    uzWL_L = BpLi(p_nStvor - 1)
-                    otmetWR = HmRi(p_nStvor - 1)
-                    uzWL_R = BpRi(p_nStvor - 1)
-                    otmetDnaV_NB = Zi(p_nStvor)
+                    pHmL = HmLi(p_nStvor - 1)
+                    pBpL = BpLi(p_nStvor - 1)
+                    pHmR = HmRi(p_nStvor - 1)
+                    pBpR = BpRi(p_nStvor - 1)
+                    pZi = Zi(p_nStvor)
 
-                    uzWL_GP = pMbi_l(p_nStvor)
-                    uzWL_NB_Io = pMbi_p(p_nStvor)
+                    pMbL = pMbi_l(p_nStvor)
+                    pMbR = pMbi_p(p_nStvor)
 
                     ' Если имеется зеленый створ слева ""
-                    If uzWL_L <> 0 Then
-                        tochkiNN(1, a) = -uzWL_L - otmetDnoLeBer
-                        tochkiNN(2, a) = don_r_tos + (otmetWL)
+                    If pBpL <> 0 Then
+                        tochkiNN(1, a) = -pBpL - pZ0L
+                        tochkiNN(2, a) = pZbi + pHmL
                         a = a + 1
                     End If
 
-                    If otmetWL <> 0 Then
-                        tochkiNN(1, a) = -otmetDnoLeBer
-                        tochkiNN(2, a) = don_r_tos + (otmetWL)
+                    If pHmL <> 0 Then
+                        tochkiNN(1, a) = -pZ0L
+                        tochkiNN(2, a) = pZbi + pHmL
                         a = a + 1
                     End If
 
@@ -1645,13 +1645,13 @@ Module modOtchet
                     ik = a
 
                     'Расчет догадки МНК
-                    curveBestFitCoef_a = fParabola_a(-otmetDnoLeBer, 0, otmetDnoLeBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos)
-                    curveBestFitCoef_b = fParabola_b(-otmetDnoLeBer, 0, otmetDnoLeBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos, curveBestFitCoef_a)
-                    curveBestFitCoef_c = fParabola_c(-otmetDnoLeBer, 0, otmetDnoLeBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos, curveBestFitCoef_a)
+                    curveBestFitCoef_a = fParabola_a(-pZ0L, 0, pZ0L, pZbi, pZbi - pHbi, pZbi)
+                    curveBestFitCoef_b = fParabola_b(-pZ0L, 0, pZ0L, pZbi, pZbi - pHbi, pZbi, curveBestFitCoef_a)
+                    curveBestFitCoef_c = fParabola_c(-pZ0L, 0, pZ0L, pZbi, pZbi - pHbi, pZbi, curveBestFitCoef_a)
 
-                    curveBestFitCoef_a_1 = fParabola_a(-otmetDnoPrBer, 0, otmetDnoPrBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos)
-                    curveBestFitCoef_b_1 = fParabola_b(-otmetDnoPrBer, 0, otmetDnoPrBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos, curveBestFitCoef_a_1)
-                    curveBestFitCoef_c_1 = fParabola_c(-otmetDnoPrBer, 0, otmetDnoPrBer, don_r_tos, don_r_tos - otmetWZ, don_r_tos, curveBestFitCoef_a_1)
+                    curveBestFitCoef_a_1 = fParabola_a(-pZ0R, 0, pZ0R, pZbi, pZbi - pHbi, pZbi)
+                    curveBestFitCoef_b_1 = fParabola_b(-pZ0R, 0, pZ0R, pZbi, pZbi - pHbi, pZbi, curveBestFitCoef_a_1)
+                    curveBestFitCoef_c_1 = fParabola_c(-pZ0R, 0, pZ0R, pZbi, pZbi - pHbi, pZbi, curveBestFitCoef_a_1)
 
                     ' This skips index ik, so tochkiNN(ik) is never written. The drawing loop
                     ' below emits both half-parabolas at that position instead, which keeps the
@@ -1659,15 +1659,15 @@ Module modOtchet
                     a = a + 1
 
                     ' Если имеется зеленый створ справа "+"
-                    If otmetWR <> 0 Then
-                        tochkiNN(1, a) = otmetDnoPrBer
-                        tochkiNN(2, a) = don_r_tos + (otmetWR)
+                    If pHmR <> 0 Then
+                        tochkiNN(1, a) = pZ0R
+                        tochkiNN(2, a) = pZbi + pHmR
                         a = a + 1
                     End If
 
-                    If uzWL_R <> 0 Then
-                        tochkiNN(1, a) = uzWL_R + otmetDnoPrBer
-                        tochkiNN(2, a) = don_r_tos + (otmetWR)
+                    If pBpR <> 0 Then
+                        tochkiNN(1, a) = pBpR + pZ0R
+                        tochkiNN(2, a) = pZbi + pHmR
                         a = a + 1
                     End If
 
@@ -1688,19 +1688,19 @@ Module modOtchet
 
                             'левые точки параболы в м-де трех точек
 
-                            pListBrovki.Add(-otmetDnoLeBer, don_r_tos)
+                            pListBrovki.Add(-pZ0L, pZbi)
 
-                            ' The left half takes 20 samples from -otmetDnoLeBer + step up to x =
+                            ' The left half takes 20 samples from -pZ0L + step up to x =
                             ' 0. The right half starts again at x = 0 (i = 1 gives 0), so the
                             ' vertex is added twice, which only adds a zero-length segment.
                             For i = 1 To 20 Step +1
-                                pDelta_X = -otmetDnoLeBer + (otmetDnoLeBer) / 20 * i
+                                pDelta_X = -pZ0L + pZ0L / 20 * i
                                 pDelta_h1 = (curveBestFitCoef_a * (pDelta_X ^ 2)) + (curveBestFitCoef_b * pDelta_X + curveBestFitCoef_c)
                                 pListBrovki.Add(pDelta_X, pDelta_h1)
                             Next i
 
                             For i = 1 To 21 Step +1
-                                pDelta_X = (otmetDnoPrBer) / 20 * (i - 1)
+                                pDelta_X = pZ0R / 20 * (i - 1)
                                 pDelta_h1 = (curveBestFitCoef_a_1 * (pDelta_X ^ 2)) + (curveBestFitCoef_b_1 * pDelta_X + curveBestFitCoef_c_1)
                                 pListBrovki.Add(pDelta_X, pDelta_h1)
                             Next i
@@ -1710,19 +1710,19 @@ Module modOtchet
                         End If
                     Next
 
-                    pList_Drp.Add(-uzWL_GP, otmetDnaV_NB)
-                    pList_Drp.Add(uzWL_NB_Io, otmetDnaV_NB)
+                    pList_Drp.Add(-pMbL, pZi)
+                    pList_Drp.Add(pMbR, pZi)
 
-                    pListVoda.Add(-otmetDnoLeBer, don_r_tos)
-                    pListVoda.Add(otmetDnoPrBer, don_r_tos)
+                    pListVoda.Add(-pZ0L, pZbi)
+                    pListVoda.Add(pZ0R, pZbi)
 
                     .GraphPane.CurveList.Clear()
 
                     Dim zgItem_Brovki, zgItem_Voda, zgItem_Drp As LineItem
 
                     zgItem_Brovki = .GraphPane.AddCurve("", pListBrovki, Color.Blue, SymbolType.Default)
-                    zgItem_Drp = .GraphPane.AddCurve("Максимальная глубина затопления " + Format((otmetDnaV_NB), "0.0") + " м", pList_Drp, Color.Red, SymbolType.XCross)
-                    zgItem_Voda = .GraphPane.AddCurve("Отметка уреза воды " + Format((don_r_tos), "0.0") + " м", pListVoda, Color.Green, SymbolType.XCross)
+                    zgItem_Drp = .GraphPane.AddCurve("Максимальная глубина затопления " + Format(pZi, "0.0") + " м", pList_Drp, Color.Red, SymbolType.XCross)
+                    zgItem_Voda = .GraphPane.AddCurve("Отметка уреза воды " + Format(pZbi, "0.0") + " м", pListVoda, Color.Green, SymbolType.XCross)
 
                     zgItem_Brovki.Line.Width = 2
                     zgItem_Drp.Line.Width = 3
