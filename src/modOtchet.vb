@@ -1805,7 +1805,7 @@ Module modOtchet
         End Sub
 
         ''' <summary>
-        ''' Draws a triangle H(t) that rises from Hb0 at Tfi to Hi0 at Tgi and falls back to Hb0 at
+        ''' Draws a triangle H(t) that rises from Hbi at Tfi to Hi at Tgi and falls back to Hbi at
         ''' Txi. The X axis is logarithmic, so all three times must be strictly positive. Min = Tfi
         ''' puts the front on the left edge, and Max = Txi·10 leaves one decade to the right.
         ''' </summary>
@@ -1817,72 +1817,70 @@ Module modOtchet
             Dim list_Hi_p_1 As New PointPairList()
             Dim list_Hi_l_1_1 As New PointPairList()
 
-            ' The local Hb0 shadows the Hb0 used in postr_grfProfil. In this method it is
-            ' Hbi(p_nStvor - 1).
-            Dim Hb0, Hi0, gf1, gf2, gf3, gf4 As Double
+            Dim pHbi, pHi, pTf, pTg, pHg, pTx As Double
 
             With frmOutput.grfGubina
 
-                Hb0 = Hbi(p_nStvor - 1)
-                Hi0 = Hi(p_nStvor)
+                pHbi = Hbi(p_nStvor - 1)
+                pHi = Hi(p_nStvor)
 
-                gf4 = Txi(p_nStvor)
-                gf1 = Tfi(p_nStvor)
-                gf2 = Tgi(p_nStvor)
-                gf3 = Hgi(p_nStvor)
+                pTx = Txi(p_nStvor)
+                pTf = Tfi(p_nStvor)
+                pTg = Tgi(p_nStvor)
+                pHg = Hgi(p_nStvor)
 
                 .GraphPane.XAxis.Type = AxisType.Log
-                .GraphPane.XAxis.Scale.Min = gf1
-                .GraphPane.XAxis.Scale.Max = gf4 * 10
+                .GraphPane.XAxis.Scale.Min = pTf
+                .GraphPane.XAxis.Scale.Max = pTx * 10
 
                 'Фронт волны (Т=0) данные (0,Hб0) и (Tfi,Hgi)
-                list_Hi_l.Add(gf1, Hb0)
-                list_Hi_l.Add(gf2, Hi0)
-                list_Hi_l.Add(gf4, Hb0)
+                list_Hi_l.Add(pTf, pHbi)
+                list_Hi_l.Add(pTg, pHi)
+                list_Hi_l.Add(pTx, pHbi)
 
                 'Прямая начала и конца волны
-                list_Hi_l_1.Add(gf1, Hb0)
-                list_Hi_l_1.Add(gf4, Hb0)
+                list_Hi_l_1.Add(pTf, pHbi)
+                list_Hi_l_1.Add(pTx, pHbi)
 
                 'Точки параллельных линий Тфi, Тгi, Тхi на оси абцисс
-                list_Hi_l_1_1.Add(gf1, 0)
-                list_Hi_l_1_1.Add(gf1, Hb0)
-                list_Hi_p.Add(gf2, 0)
-                list_Hi_p.Add(gf2, Hi0)
-                list_Hi_p_1.Add(gf4, 0)
-                list_Hi_p_1.Add(gf4, Hb0)
+                list_Hi_l_1_1.Add(pTf, 0)
+                list_Hi_l_1_1.Add(pTf, pHbi)
+                list_Hi_p.Add(pTg, 0)
+                list_Hi_p.Add(pTg, pHi)
+                list_Hi_p_1.Add(pTx, 0)
+                list_Hi_p_1.Add(pTx, pHbi)
 
                 .GraphPane.CurveList.Clear()
                 .GraphPane.GraphObjList.Clear()
 
                 'Нарисовать линию Хг{i}
-                Dim ArrowObj_1 As ArrowObj = New ArrowObj(gf2, Hb0 + 0.5 * (Hi0 - Hb0), gf2, Hb0)
+                Dim ArrowObj_1 As ArrowObj = New ArrowObj(pTg, pHbi + 0.5 * (pHi - pHbi), pTg, pHbi)
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                ArrowObj_1 = New ArrowObj(gf2, Hb0 + 0.5 * (Hi0 - Hb0), gf2, Hi0)
+                ArrowObj_1 = New ArrowObj(pTg, pHbi + 0.5 * (pHi - pHbi), pTg, pHi)
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                Dim Note As TextObj = New TextObj("Hг" & p_nStvor & "=" & Format((gf3), "0.00") & " м", gf2, Hb0 + 0.5 * (Hi0 - Hb0))
+                Dim Note As TextObj = New TextObj("Hг" & p_nStvor & "=" & Format(pHg, "0.00") & " м", pTg, pHbi + 0.5 * (pHi - pHbi))
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Hi" & p_nStvor & "=" & Format((Hi0), "0.00") & " м", gf2, Hi0 + 0.5)
+                Note = New TextObj("Hi" & p_nStvor & "=" & Format(pHi, "0.00") & " м", pTg, pHi + 0.5)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Hб" & p_nStvor & "=" & Format((Hb0), "0.00") & " м", gf4, Hb0 + 0.5)
+                Note = New TextObj("Hб" & p_nStvor & "=" & Format(pHbi, "0.00") & " м", pTx, pHbi + 0.5)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тф" & p_nStvor & "=" & Format((gf1), "0.000") & " ч", gf1, Hb0 / 2)
+                Note = New TextObj("Тф" & p_nStvor & "=" & Format(pTf, "0.000") & " ч", pTf, pHbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тг" & p_nStvor & "=" & Format((gf2), "0.000") & " ч", gf2, Hb0 / 2)
+                Note = New TextObj("Тг" & p_nStvor & "=" & Format(pTg, "0.000") & " ч", pTg, pHbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тх" & p_nStvor & "=" & Format((gf4), "0.00") & " ч", gf4, Hb0 / 2)
+                Note = New TextObj("Тх" & p_nStvor & "=" & Format(pTx, "0.00") & " ч", pTx, pHbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfGubina.GraphPane.GraphObjList.Add(Note)
 
@@ -1933,8 +1931,8 @@ Module modOtchet
             Dim list_Bi_l_1_1 As New PointPairList()
             Dim list_Bi_l_1_2 As New PointPairList()
 
-            Dim gf1, gf2, gf3, gf4 As Double
-            Dim Bbi0, Boi0 As Double
+            Dim pTf, pTg, pTx, pB As Double
+            Dim pMbL, pMbR As Double
 
             With frmOutput.grfShirina
 
@@ -1943,62 +1941,62 @@ Module modOtchet
                 con = New OleDbConnection(perConStr)
                 If con.State = ConnectionState.Closed Then con.Open()
 
-                Bbi0 = pMbi_l(p_nStvor)
-                Boi0 = pMbi_p(p_nStvor)
+                pMbL = pMbi_l(p_nStvor)
+                pMbR = pMbi_p(p_nStvor)
                 ' The peak width is the sum of both banks. Example: 350 + 420 = 770 m, and the
-                ' label below sits gf4/20 = 38.5 m above the peak.
-                gf4 = Bbi0 + Boi0
+                ' label below sits pB/20 = 38.5 m above the peak.
+                pB = pMbL + pMbR
 
-                gf3 = Txi(p_nStvor)
-                gf1 = Tfi(p_nStvor)
-                gf2 = Tgi(p_nStvor)
+                pTx = Txi(p_nStvor)
+                pTf = Tfi(p_nStvor)
+                pTg = Tgi(p_nStvor)
 
                 .GraphPane.XAxis.Type = AxisType.Log
-                .GraphPane.XAxis.Scale.Min = gf1
-                .GraphPane.XAxis.Scale.Max = gf3 * 10
+                .GraphPane.XAxis.Scale.Min = pTf
+                .GraphPane.XAxis.Scale.Max = pTx * 10
 
                 'Фронт волны (Т=0) X=t, Y=Vbi г
-                list_Bi_l.Add(gf1, Bbi(p_nStvor - 1))
-                list_Bi_l.Add(gf2, gf4)
-                list_Bi_l.Add(gf3, Bbi(p_nStvor - 1))
+                list_Bi_l.Add(pTf, Bbi(p_nStvor - 1))
+                list_Bi_l.Add(pTg, pB)
+                list_Bi_l.Add(pTx, Bbi(p_nStvor - 1))
 
                 'Прямая начала и конца волны - вертикальные стрелки
                 list_Bi_l_1.Add(.GraphPane.XAxis.Scale.Min, Bbi(p_nStvor - 1))
-                list_Bi_l_1.Add(gf3, Bbi(p_nStvor - 1))
+                list_Bi_l_1.Add(pTx, Bbi(p_nStvor - 1))
 
                 'Точки параллельных линий Тфi, Тгi, Тхi на оси абцисс
-                list_Bi_l_1_1.Add(gf1, 0)
-                list_Bi_l_1_1.Add(gf1, Bbi(p_nStvor - 1))
-                list_Bi_l_1_2.Add(gf3, 0)
-                list_Bi_l_1_2.Add(gf3, Bbi(p_nStvor - 1))
+                list_Bi_l_1_1.Add(pTf, 0)
+                list_Bi_l_1_1.Add(pTf, Bbi(p_nStvor - 1))
+                list_Bi_l_1_2.Add(pTx, 0)
+                list_Bi_l_1_2.Add(pTx, Bbi(p_nStvor - 1))
 
                 .GraphPane.CurveList.Clear()
                 .GraphPane.GraphObjList.Clear()
 
                 'Нарисовать линию Хг{i}
-                Dim ArrowObj_1 As ArrowObj = New ArrowObj(gf2, gf4 / 2, gf2, gf4)
+                Dim ArrowObj_1 As ArrowObj = New ArrowObj(pTg, pB / 2, pTg, pB)
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                ArrowObj_1 = New ArrowObj(gf2, gf4 / 2, gf2, 0)
+                ArrowObj_1 = New ArrowObj(pTg, pB / 2, pTg, 0)
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                Dim Note As TextObj = New TextObj("В" & p_nStvor & "=" & Format((Bbi0), "0.00") & "+" & Format((Boi0), "0.00") & "=" & Format((gf4), "0.00") & " м", gf2, gf4 + gf4 / 20)
+                Dim Note As TextObj = New TextObj("В" & p_nStvor & "=" & Format(pMbL, "0.00") & "+" & Format(pMbR, "0.00") & "=" & Format(pB, "0.00") & " м", pTg, pB + pB / 20)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Вб" & p_nStvor & "=" & Format((Bbi(p_nStvor - 1)), "0.00") & " м", gf3, Bbi(p_nStvor - 1) + gf4 / 20)
+                Note = New TextObj("Вб" & p_nStvor & "=" & Format((Bbi(p_nStvor - 1)), "0.00") & " м", pTx, Bbi(p_nStvor - 1) + pB / 20)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тф" & p_nStvor & "=" & Format((gf1), "0.000") & " ч", gf1, Bbi(p_nStvor - 1) / 2)
+                Note = New TextObj("Тф" & p_nStvor & "=" & Format(pTf, "0.000") & " ч", pTf, Bbi(p_nStvor - 1) / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тг" & p_nStvor & "=" & Format((gf2), "0.000") & " ч", gf2, Bbi(p_nStvor - 1) / 2)
+                Note = New TextObj("Тг" & p_nStvor & "=" & Format(pTg, "0.000") & " ч", pTg, Bbi(p_nStvor - 1) / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тх" & p_nStvor & "=" & Format((gf3), "0.00") & " ч", gf3, Bbi(p_nStvor - 1) / 2)
+                Note = New TextObj("Тх" & p_nStvor & "=" & Format(pTx, "0.00") & " ч", pTx, Bbi(p_nStvor - 1) / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfShirina.GraphPane.GraphObjList.Add(Note)
 
@@ -2050,64 +2048,64 @@ Module modOtchet
             Dim list_Vi_l_1_1 As New PointPairList()
             Dim list_Vi_l_1_2 As New PointPairList()
 
-            Dim pVbi_l, pVi, gf1, gf2, gf3 As Double
+            Dim pVbi, pVi, pTf, pTg, pTx As Double
 
             With frmOutput.grfSkorost
 
-                pVbi_l = Vbi(p_nStvor - 1)
+                pVbi = Vbi(p_nStvor - 1)
                 pVi = Vi(p_nStvor)
 
-                gf3 = Txi(p_nStvor)
-                gf1 = Tfi(p_nStvor)
-                gf2 = Tgi(p_nStvor)
+                pTx = Txi(p_nStvor)
+                pTf = Tfi(p_nStvor)
+                pTg = Tgi(p_nStvor)
 
                 .GraphPane.XAxis.Type = AxisType.Log
-                .GraphPane.XAxis.Scale.Min = gf1
-                .GraphPane.XAxis.Scale.Max = gf3 * 10
+                .GraphPane.XAxis.Scale.Min = pTf
+                .GraphPane.XAxis.Scale.Max = pTx * 10
                 'Фронт волны (Т=0) X=t, Y=Vbi
-                list_Vi_l.Add(gf1, pVbi_l)
-                list_Vi_l.Add(gf2, pVi)
+                list_Vi_l.Add(pTf, pVbi)
+                list_Vi_l.Add(pTg, pVi)
 
-                list_Vi_l.Add(gf3, pVbi_l)
+                list_Vi_l.Add(pTx, pVbi)
 
                 'Прямая начала и конца волны - вертикальные стрелки
-                list_Vi_l_1.Add(.GraphPane.XAxis.Scale.Min, pVbi_l)
-                list_Vi_l_1.Add(gf3, pVbi_l)
+                list_Vi_l_1.Add(.GraphPane.XAxis.Scale.Min, pVbi)
+                list_Vi_l_1.Add(pTx, pVbi)
 
                 'Точки параллельных линий Тфi, Тгi, Тхi на оси абцисс
-                list_Vi_l_1_1.Add(gf1, 0)
-                list_Vi_l_1_1.Add(gf1, pVbi_l)
-                list_Vi_l_1_2.Add(gf3, 0)
-                list_Vi_l_1_2.Add(gf3, pVbi_l)
+                list_Vi_l_1_1.Add(pTf, 0)
+                list_Vi_l_1_1.Add(pTf, pVbi)
+                list_Vi_l_1_2.Add(pTx, 0)
+                list_Vi_l_1_2.Add(pTx, pVbi)
 
                 .GraphPane.CurveList.Clear()
                 .GraphPane.GraphObjList.Clear()
 
 
                 'Нарисовать линию Хг{i}
-                Dim ArrowObj_1 As ArrowObj = New ArrowObj(gf2, pVi / 2, gf2, pVi)
+                Dim ArrowObj_1 As ArrowObj = New ArrowObj(pTg, pVi / 2, pTg, pVi)
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                ArrowObj_1 = New ArrowObj(gf2, pVi / 2, gf2, 0)
+                ArrowObj_1 = New ArrowObj(pTg, pVi / 2, pTg, 0)
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(ArrowObj_1)
 
-                Dim Note As TextObj = New TextObj("V" & p_nStvor & "=" & Format((pVi), "0.00") & " м/с", gf2, pVi + pVi / 20)
+                Dim Note As TextObj = New TextObj("V" & p_nStvor & "=" & Format(pVi, "0.00") & " м/с", pTg, pVi + pVi / 20)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Vб" & p_nStvor & "=" & Format((pVbi_l), "0.00") & " м/с", gf3, pVbi_l + pVi / 20)
+                Note = New TextObj("Vб" & p_nStvor & "=" & Format(pVbi, "0.00") & " м/с", pTx, pVbi + pVi / 20)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тф" & p_nStvor & "=" & Format((gf1), "0.000") & " ч", gf1, pVbi_l / 2)
+                Note = New TextObj("Тф" & p_nStvor & "=" & Format(pTf, "0.000") & " ч", pTf, pVbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тг" & p_nStvor & "=" & Format((gf2), "0.000") & " ч", gf2, pVbi_l / 2)
+                Note = New TextObj("Тг" & p_nStvor & "=" & Format(pTg, "0.000") & " ч", pTg, pVbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(Note)
 
-                Note = New TextObj("Тх" & p_nStvor & "=" & Format((gf3), "0.00") & " ч", gf3, pVbi_l / 2)
+                Note = New TextObj("Тх" & p_nStvor & "=" & Format(pTx, "0.00") & " ч", pTx, pVbi / 2)
                 Note.FontSpec.Border.IsVisible = False
                 frmOutput.grfSkorost.GraphPane.GraphObjList.Add(Note)
 
