@@ -868,18 +868,18 @@ Module modOtchet
                 ' при отметке Вр_с_я<3  (relief can saw is less than 3 metres high) отсечение не выполняется
                 If pHi_Gr_1 > 3 Then
 
-                    Dim xArrow, yArrow, x1, x2 As Double
+                    Dim xArrow, yArrow, x1, y1 As Double
 
                     'рисую стрелки снизу вверх от нижнего бьефа
 
                     xArrow = pGr_1
                     yArrow = 1
                     x1 = 0
-                    x2 = 1
+                    y1 = 1
 
-                    ' ArrowObj takes start x, start y, end x, end y, so x2 here is a Y value. The
-                    ' arrow runs from (0, 1 h) to (pGr_1, 1 h) in scale units.
-                    Dim Arrow_I As New ArrowObj(x1, x2, xArrow, yArrow)
+                    ' ArrowObj takes start x, start y, end x, end y. The arrow runs from (0, 1 h)
+                    ' to (pGr_1, 1 h) in scale units.
+                    Dim Arrow_I As New ArrowObj(x1, y1, xArrow, yArrow)
                     Arrow_I.Line.Color = Color.Red
                     .GraphPane.GraphObjList.Add(Arrow_I)
 
