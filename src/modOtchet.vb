@@ -1622,10 +1622,6 @@ Module modOtchet
                     pBpL = BpLi(p_nStvor - 1)
                     pHmR = HmRi(p_nStvor - 1)
                     pBpR = BpRi(p_nStvor - 1)
-                    pZi = Zi(p_nStvor)
-
-                    pMbL = pMbi_l(p_nStvor)
-                    pMbR = pMbi_p(p_nStvor)
 
                     ' Если имеется зеленый створ слева ""
                     If pBpL <> 0 Then
